@@ -39,18 +39,22 @@ Public Class Form1
                 ' Status bits 1 to 4 select picture boxes 1 to 4, and only the first set bit is
                 ' used.
                 If ((Status >> 1) And &H1) = 1 Then
+                    If pictureBox1.Image IsNot bmp AndAlso pictureBox1.Image IsNot Nothing Then pictureBox1.Image.Dispose()
                     pictureBox1.Image = bmp
                     pictureBox1.Width = bmp.Width
                     pictureBox1.Height = bmp.Height
                 ElseIf ((Status >> 2) And &H1) = 1 Then
+                    If pictureBox2.Image IsNot bmp AndAlso pictureBox2.Image IsNot Nothing Then pictureBox2.Image.Dispose()
                     pictureBox2.Image = bmp
                     pictureBox2.Width = bmp.Width
                     pictureBox2.Height = bmp.Height
                 ElseIf ((Status >> 3) And &H1) = 1 Then
+                    If pictureBox3.Image IsNot bmp AndAlso pictureBox3.Image IsNot Nothing Then pictureBox3.Image.Dispose()
                     pictureBox3.Image = bmp
                     pictureBox3.Width = bmp.Width
                     pictureBox3.Height = bmp.Height
                 ElseIf ((Status >> 4) And &H1) = 1 Then
+                    If pictureBox4.Image IsNot bmp AndAlso pictureBox4.Image IsNot Nothing Then pictureBox4.Image.Dispose()
                     pictureBox4.Image = bmp
                     pictureBox4.Width = bmp.Width
                     pictureBox4.Height = bmp.Height

@@ -67,6 +67,10 @@ Public Class Form1Tests
         Assert.Null(Find(Of PictureBox)("pictureBox4").Image)
         Dim seen As Integer = Count()
         Assert.True(WaitFor(Function() Count() > seen), "Interrupt Count stopped rising")
+        ' A box releases the frame that a newer one replaces; a released Bitmap has no width.
+        Dim shown As Image = box1.Image
+        Assert.True(WaitFor(Function() box1.Image IsNot shown), "box 1 got no newer frame")
+        Assert.Throws(Of ArgumentException)(Function() shown.Width)
     End Sub
 
     <Fact>
