@@ -35,7 +35,6 @@ Public Class Form1
 
                 AngeloRTV.AngeloRTV_Get_Int_Status(PortNo, Status)
 
-                Dim ch As Byte = 0
                 ' Status bits 1 to 4 select picture boxes 1 to 4, and only the first set bit is
                 ' used.
                 If ((Status >> 1) And &H1) = 1 Then
