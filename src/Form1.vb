@@ -92,7 +92,7 @@ Public Class Form1
         comboBox_format.SelectedIndex = 0
         radioButton_callback.Select()
 
-        For port_tmp = 0 To 3
+        For port_tmp = 0 To Port_Per_Card - 1
             AngeloRTV.AngeloRTV_Initial(port_tmp)
         Next
 
@@ -124,7 +124,7 @@ Public Class Form1
 
         Int_Count = 0
         ' Every port is stopped before the selected one is reconfigured.
-        For port_tmp = 0 To 3
+        For port_tmp = 0 To Port_Per_Card - 1
             AngeloRTV.AngeloRTV_Capture_Stop(port_tmp)
         Next
 
@@ -147,7 +147,7 @@ Public Class Form1
     Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Dim port_tmp As Int16
 
-        For port_tmp = 0 To 3
+        For port_tmp = 0 To Port_Per_Card - 1
             AngeloRTV.AngeloRTV_Capture_Stop(port_tmp)
             AngeloRTV.AngeloRTV_Close(port_tmp)
         Next
